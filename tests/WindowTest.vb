@@ -20,11 +20,12 @@ Public MustInherit Class WindowTest
     End Function
 
     Protected Sub New()
-        Registry.LocalMachine.DeleteSubKeyTree(LineDisplayKey, False)
-        Registry.ClassesRoot.DeleteSubKeyTree("CLSID", False)
+        ' TempFolder comes first, as it points the registry at its folder.
         For Each sPort As String In Directory.GetFiles(TempFolder, "COM*")
             File.Delete(sPort)
         Next
+        Registry.LocalMachine.DeleteSubKeyTree(LineDisplayKey, False)
+        Registry.ClassesRoot.DeleteSubKeyTree("CLSID", False)
     End Sub
 
     Protected Function StartMain() As frmMain
