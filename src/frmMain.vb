@@ -36,6 +36,7 @@ Public Class frmMain
         sRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\OLEforRetail\ServiceOPOS\LineDisplay", True)
         Try
             sSubKeys = sRegKey.GetSubKeyNames
+            sRegKey.Close()
 
             lstDeviceName.Items.Clear()
             For Each sDeviceName In sSubKeys
@@ -67,6 +68,7 @@ Public Class frmMain
         Else
             'Registered already
             CCOisRegistered = True
+            sKey.Close()
         End If
 
     End Function
@@ -197,6 +199,8 @@ Public Class frmMain
         Catch ex As Exception
             MsgBox(ex.ToString)
             DeleteDeviceFromReg = False
+        Finally
+            If Not sKey Is Nothing Then sKey.Close()
         End Try
 
     End Function
@@ -305,6 +309,9 @@ Public Class frmMain
                     getRegValue.MaximumX = .GetValue("MaximumX")
                     getRegValue.MaxinumY = .GetValue("MaximumY")
                     getRegValue.ModeName = .GetValue("Mode")
+                    ' A value the key lacks keeps the one getRegValue already holds.
+                    getRegValue.mDefault = .GetValue("", getRegValue.mDefault)
+                    getRegValue.PowerState = .GetValue("PowerState", getRegValue.PowerState)
                     .Close()
                 End With
                 GetDeviceInfo = 100
@@ -348,8 +355,11 @@ Public Class frmMain
             If .IsOK Then
                 newDeviceName = .DeviceName
 
-                'Remove the item from registry first.
-                If DeleteDeviceFromReg(oldDeviceName) Then
+                'Remove the item from registry first, unless the new name is another device's;
+                'registry key names ignore case.
+                If StrComp(newDeviceName, oldDeviceName, CompareMethod.Text) <> 0 And Not DeviceNotDuplicated(newDeviceName) Then
+                    MsgBox("[" & newDeviceName & "] is already used.", MsgBoxStyle.Exclamation)
+                ElseIf DeleteDeviceFromReg(oldDeviceName) Then
                     ' The position is taken before removal so the renamed entry is inserted at the
                     ' same place.
                     Index = lstDeviceName.FindStringExact(oldDeviceName)
@@ -358,10 +368,13 @@ Public Class frmMain
                     getRegValue.PortName = .PortName
                     getRegValue.mDebug = .cmbDebug.SelectedIndex
 
-                    ' The key is rebuilt from getRegValue. GetDeviceInfo does not read the default
-                    ' value or PowerState, so those come from the new LineDisplayProperty. The
-                    ' list is updated whatever AddDeviceIntoReg returns.
-                    Call AddDeviceIntoReg(newDeviceName, getRegValue)
+                    ' The key is rebuilt from getRegValue as GetDeviceInfo read it. If the new key
+                    ' can't be made, the device is written back under its old name.
+                    If Not AddDeviceIntoReg(newDeviceName, getRegValue) Then
+                        MsgBox("Can't create specified device name.", MsgBoxStyle.Exclamation)
+                        newDeviceName = oldDeviceName
+                        Call AddDeviceIntoReg(newDeviceName, getRegValue)
+                    End If
                     lstDeviceName.Items.Insert(Index, newDeviceName)
                 End If
             End If
@@ -386,8 +399,8 @@ Public Class frmMain
         Dim Index As Integer
 
         With lstDeviceName
-            'First remove it from registry
-            Call DeleteDeviceFromReg(.Text)
+            'First remove it from registry; if that fails, the list keeps it too.
+            If Not DeleteDeviceFromReg(.Text) Then Exit Sub
 
             'Remove the item from listbox
             Index = lstDeviceName.SelectedIndex

@@ -75,6 +75,41 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClick_RefusesAnotherDevicesNameAndKeepsStoredValues()
+        Dim frm As frmMain = StartMain()
+        RegisterDevice(frm, 0, "lane1", 0, 0)
+        RegisterDevice(frm, 1, "lane2", 1, 0)
+        Using sKey As RegistryKey = Registry.LocalMachine.OpenSubKey(LineDisplayKey & "\lane1", True)
+            sKey.SetValue("", "Other.Service")
+            sKey.SetValue("PowerState", 2001)
+        End Using
+        frm.lstDeviceName.SelectedIndex = 0
+        Dim sMessage As String = Nothing
+        WhenMessageShown(Sub(s) sMessage = s)
+        WhenSettingShown(Sub(dlg)
+                             dlg.txtDeviceName.Text = "LANE2"
+                             dlg.btnOK.PerformClick()
+                         End Sub)
+
+        Raise(frm.lstDeviceName, "DoubleClick")
+
+        Assert.Equal("[LANE2] is already used.", sMessage)
+        Assert.Equal("DSP830_MultiNational", DeviceKey("lane2").GetValue("Mode"))
+        Assert.Equal({"lane1", "lane2"}, frm.lstDeviceName.Items.Cast(Of String)())
+
+        WhenSettingShown(Sub(dlg)
+                             dlg.cboPort.SelectedIndex = 4
+                             dlg.btnOK.PerformClick()
+                         End Sub)
+        Raise(frm.lstDeviceName, "DoubleClick")
+
+        Dim sKept As RegistryKey = DeviceKey("lane1")
+        Assert.Equal("COM5", sKept.GetValue("Port"))
+        Assert.Equal("Other.Service", sKept.GetValue(""))
+        Assert.Equal("2001", CStr(sKept.GetValue("PowerState")))
+    End Sub
+
+    <Fact>
     Public Sub Unreg_RemovesDeviceMovesSelectionAndDisablesWhenEmpty()
         Dim frm As frmMain = StartMain()
         RegisterDevice(frm, 0, "lane1", 0, 0)
