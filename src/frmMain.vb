@@ -75,7 +75,6 @@ Public Class frmMain
 
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim index As Long
         Dim i As Long
 
         RegValue(0) = New LineDisplayProperty(DSP840)
@@ -83,10 +82,8 @@ Public Class frmMain
         RegValue(2) = New DSP830_00_2x7_property(DSP830_CHINESE)
         RegValue(3) = New DSP830_00_4x15_property(DSP830_CHINESE)
 
-        index = RegValue.GetLowerBound(0)
-
         lstModelName.Items.Clear()
-        For i = index To RegValue.GetUpperBound(0)
+        For i = RegValue.GetLowerBound(0) To RegValue.GetUpperBound(0)
             With lstModelName
                 .Items.Add(RegValue(i).ListModeName)
                 ' Each pass selects the item just added, so the last model (index 3) ends up
@@ -209,8 +206,6 @@ Public Class frmMain
     Private Sub btnReg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReg.Click
         Dim MySetting As New frmSetting
         Dim sDeviceName As String
-        Dim sPortName As String
-        Dim ret As Boolean
 
 
         With MySetting
@@ -223,7 +218,6 @@ Public Class frmMain
             If (.IsOK) Then
                 If DeviceNotDuplicated(.DeviceName) Then
                     sDeviceName = .DeviceName
-                    sPortName = .PortName
 
                     ' The port and debug choice are stored on the shared model entry, so they stay
                     ' on that model for the next registration.
@@ -231,8 +225,7 @@ Public Class frmMain
                     RegValue(lstModelName.SelectedIndex).DeviceName = .DeviceName
                     RegValue(lstModelName.SelectedIndex).mDebug = .cmbDebug.SelectedIndex
 
-                    ret = AddDeviceIntoReg(sDeviceName, RegValue(lstModelName.SelectedIndex))
-                    If ret Then
+                    If AddDeviceIntoReg(sDeviceName, RegValue(lstModelName.SelectedIndex)) Then
                         lstDeviceName.Items.Add(sDeviceName)
                         lstDeviceName.SelectedIndex = lstDeviceName.Items.Count - 1
                         btnUnreg.Enabled = True
