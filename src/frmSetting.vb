@@ -213,7 +213,6 @@ Public Class frmSetting
 
     Public Function PrepareCheckHealthMsg(ByRef iDSPMode As Integer, ByRef sPortInit As String) As Integer
         Dim LineDisplayRec As LineDisplayProperty
-        Dim tempGetDeviceInfo As Integer
 
         ' PortInit's Variables
         Dim LD_PORT_BAUDRATE As String = ""
@@ -224,21 +223,16 @@ Public Class frmSetting
         ' Define DSP Name
         Dim DSPName As String
 
-        LD_PORT_DATABITS = CStr(8)          ' Fix => 8
-        LD_PORT_STOPBITS = CStr(1)          ' Fix => 1
+        LD_PORT_DATABITS = "8"              ' Fix => 8
+        LD_PORT_STOPBITS = "1"              ' Fix => 1
 
         '////////////////////////////////////////////////////////////////////////////////////////////////////
         LineDisplayRec = New LineDisplayProperty
-        tempGetDeviceInfo = -1
-
-        DSPName = ""
 
         DSPName = Me.txtModelName.Text
-        tempGetDeviceInfo = frmMain.GetDeviceInfo(DSPName, LineDisplayRec)
-
 
         ' 100 means the device record was found; otherwise fixed values of 19200 and N are used.
-        If tempGetDeviceInfo = 100 Then
+        If frmMain.GetDeviceInfo(DSPName, LineDisplayRec) = 100 Then
             LD_PORT_BAUDRATE = LineDisplayRec.Baudrate
 
             Select Case LineDisplayRec.Parity
@@ -257,7 +251,7 @@ Public Class frmSetting
             '////////////////////////////////////////////////////////////////////////////////////////////////////
 
         Else    ' Can't get terminal device info
-            LD_PORT_BAUDRATE = CStr(19200)      ' Fix Baudrate => 19200
+            LD_PORT_BAUDRATE = "19200"          ' Fix Baudrate => 19200
             LD_PORT_PARITY = "N"                ' Fix Parity => "N"
         End If
 
