@@ -381,9 +381,9 @@ Public Class frmMain
         ' regsvr32, and /s hides its result, so the checkbox is not rechecked against the
         ' registry.
         If chkRegControlObject.Checked Then
-            Call Shell(Chr(34) & My.Application.Info.DirectoryPath + "\Regsvr32.exe" & Chr(34) & " OPOSLineDisplay.ocx /s", AppWinStyle.NormalNoFocus)
+            Call Shell(ControlChars.Quote & My.Application.Info.DirectoryPath + "\Regsvr32.exe" & ControlChars.Quote & " OPOSLineDisplay.ocx /s", AppWinStyle.NormalNoFocus)
         Else
-            Call Shell(Chr(34) & My.Application.Info.DirectoryPath + "\Regsvr32.exe" & Chr(34) & " OPOSLineDisplay.ocx /u /s", AppWinStyle.NormalNoFocus)
+            Call Shell(ControlChars.Quote & My.Application.Info.DirectoryPath + "\Regsvr32.exe" & ControlChars.Quote & " OPOSLineDisplay.ocx /u /s", AppWinStyle.NormalNoFocus)
         End If
 
     End Sub
